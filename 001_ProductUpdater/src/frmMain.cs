@@ -1,0 +1,209 @@
+using System;
+using System.Diagnostics;
+using System.IO;
+using System.Runtime.CompilerServices;
+using System.Windows.Forms;
+
+namespace Product_Updater
+{
+    public partial class frmMain
+    {
+        private string sUpdateFileWebLocation;
+        private string sUpdateFileName;
+        private string sAppName;
+
+        public frmMain()
+        {
+            this.Load += frmMain_Load;
+            sUpdateFileWebLocation = "";
+            sUpdateFileName = "";
+            sAppName = "";
+            InitializeComponent();
+        }
+
+        private void butCancel_Click(object sender, EventArgs e)
+        {
+            Close();
+        }
+
+        private void butUpdate_Click(object sender, EventArgs e)
+        {
+            butUpdate.Enabled = false;
+            lblStatus.Text = "Connecting to Download Site ...";
+            this.Refresh();
+            if (internetConnectionValid())
+            {
+                lblStatus.Text = "Downloading Updates ...";
+                this.Refresh();
+                if (downloadUpdate())
+                {
+                    lblStatus.Text = "Installing Updates ...";
+                    this.Refresh();
+                    WindowState = FormWindowState.Minimized;
+                    if (installUpdate())
+                    {
+                        lblStatus.Text = "Application Updating is Completed,\r\nPlease Restart your Application ...";
+                    }
+                    else
+                    {
+                        lblStatus.Text = "Application Update Failed,\r\nPlease Try Again Later ...";
+                        butUpdate.Enabled = true;
+                    }
+                    WindowState = FormWindowState.Normal;
+                    butCancel.Text = "Close";
+                }
+                else
+                {
+                    lblStatus.Text = "Download Failed,\r\nPlease Try Again Later ...";
+                    butUpdate.Enabled = true;
+                }
+            }
+            else
+            {
+                lblStatus.Text = "Unable to Connect to Download Site,\r\nPlease Check your Connection,\r\nor Try Again Later ...";
+                butUpdate.Enabled = true;
+            }
+        }
+
+        [MethodImpl(MethodImplOptions.NoInlining | MethodImplOptions.NoOptimization)]
+        private void frmMain_Load(object sender, EventArgs e)
+        {
+            string strArg;
+            foreach (var currentStrArg in My.MyProject.Application.CommandLineArgs)
+            {
+                strArg = currentStrArg;
+                string strWork = strArg.Length >= 3 ? strArg.Substring(0, 3) : strArg;
+                if (strWork == "/f=")
+                {
+                    sUpdateFileName = strArg.Substring(3, strArg.Length - 3);
+                }
+                else if (strWork == "/l=")
+                {
+                    sUpdateFileWebLocation = strArg.Substring(3, strArg.Length - 3);
+                }
+                else if (strWork == "/n=")
+                {
+                    sAppName = strArg.Substring(3, strArg.Length - 3);
+                }
+            }
+            if (sUpdateFileName.Length > 0)
+            {
+                if (sUpdateFileWebLocation.Length > 0)
+                {
+                    if (sAppName.Length > 0)
+                    {
+                        if (!sUpdateFileWebLocation.EndsWith("/"))
+                        {
+                            sUpdateFileWebLocation = sUpdateFileWebLocation + "/";
+                        }
+                        Text = " " + sAppName + " Updater";
+                        lblStatus.Text = "Ready to Update ...";
+                    }
+                    else
+                    {
+                        Microsoft.VisualBasic.Interaction.MsgBox("Invalid Parramter List", Microsoft.VisualBasic.MsgBoxStyle.Critical, "Application Updater");
+                        Microsoft.VisualBasic.CompilerServices.ProjectData.EndApp();
+                    }
+                }
+                else
+                {
+                    Microsoft.VisualBasic.Interaction.MsgBox("Invalid Parramter List", Microsoft.VisualBasic.MsgBoxStyle.Critical, "Application Updater");
+                    Microsoft.VisualBasic.CompilerServices.ProjectData.EndApp();
+                }
+            }
+            else
+            {
+                Microsoft.VisualBasic.Interaction.MsgBox("Invalid Parramter List", Microsoft.VisualBasic.MsgBoxStyle.Critical, "Application Updater");
+                Microsoft.VisualBasic.CompilerServices.ProjectData.EndApp();
+            }
+        }
+
+        private bool internetConnectionValid()
+        {
+            bool internetConnectionValidRet = default;
+            try
+            {
+                System.Net.WebResponse myResp;
+                var myUri = new Uri("http://www.melravan.com/");
+                System.Net.WebRequest myReq = System.Net.WebRequest.Create(myUri);
+                myResp = null;
+                try
+                {
+                    myResp = myReq.GetResponse();
+                    myResp.Close();
+                    myReq = null;
+                    internetConnectionValidRet = true;
+                }
+                catch (Exception ex)
+                {
+                    Microsoft.VisualBasic.CompilerServices.ProjectData.SetProjectError(ex);
+                    var e = ex;
+                    if (myResp != null)
+                    {
+                        myResp.Close();
+                    }
+                    myReq = null;
+                    internetConnectionValidRet = false;
+                    Microsoft.VisualBasic.CompilerServices.ProjectData.ClearProjectError();
+                }
+            }
+            catch (Exception ex)
+            {
+                Microsoft.VisualBasic.CompilerServices.ProjectData.SetProjectError(ex);
+                var e = ex;
+                Microsoft.VisualBasic.Interaction.MsgBox(e.Message, Microsoft.VisualBasic.MsgBoxStyle.Critical, "Application Update");
+                internetConnectionValidRet = false;
+                Microsoft.VisualBasic.CompilerServices.ProjectData.ClearProjectError();
+            }
+
+            return internetConnectionValidRet;
+        }
+
+        private bool downloadUpdate()
+        {
+            bool downloadUpdateRet = default;
+            try
+            {
+                if (File.Exists(Application.LocalUserAppDataPath + @"\" + sUpdateFileName))
+                    File.Delete(Application.LocalUserAppDataPath + @"\" + sUpdateFileName);
+                My.MyProject.Computer.Network.DownloadFile(sUpdateFileWebLocation + sUpdateFileName, Application.LocalUserAppDataPath + @"\" + sUpdateFileName);
+                downloadUpdateRet = true;
+            }
+            catch (Exception ex)
+            {
+                Microsoft.VisualBasic.CompilerServices.ProjectData.SetProjectError(ex);
+                var e = ex;
+                Microsoft.VisualBasic.Interaction.MsgBox(e.Message, Microsoft.VisualBasic.MsgBoxStyle.Critical, "Application Update");
+                downloadUpdateRet = false;
+                Microsoft.VisualBasic.CompilerServices.ProjectData.ClearProjectError();
+            }
+
+            return downloadUpdateRet;
+        }
+
+        private bool installUpdate()
+        {
+            bool installUpdateRet = default;
+            try
+            {
+                Process procInvoice = new Process();
+                procInvoice.StartInfo.FileName = Application.LocalUserAppDataPath + @"\" + sUpdateFileName;
+                procInvoice.StartInfo.Arguments = "";
+                procInvoice.StartInfo.CreateNoWindow = true;
+                procInvoice.Start();
+                procInvoice.WaitForExit();
+                installUpdateRet = true;
+            }
+            catch (Exception ex)
+            {
+                Microsoft.VisualBasic.CompilerServices.ProjectData.SetProjectError(ex);
+                var e = ex;
+                Microsoft.VisualBasic.Interaction.MsgBox(e.Message, Microsoft.VisualBasic.MsgBoxStyle.Critical, "Application Update");
+                installUpdateRet = false;
+                Microsoft.VisualBasic.CompilerServices.ProjectData.ClearProjectError();
+            }
+
+            return installUpdateRet;
+        }
+    }
+}

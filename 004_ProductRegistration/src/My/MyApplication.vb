@@ -1,0 +1,10 @@
+Namespace My
+
+    ''' <summary>
+    ''' My Application Events
+    ''' </summary>
+    Partial Class MyApplication
+
+    End Class
+
+End Namespace
