@@ -197,7 +197,7 @@ Public Class clReg
                     ' Open Tip DataSet
                     objDSTips = objData.GetDataSet("Tips")
                     If objDSTips IsNot Nothing Then
-                        If objDSTips.SetRow(RandomNumber(1, objDSTips.RowCount) - 1) Then
+                        If objDSTips.SetRow(RandomNumber(1, objDSTips.RowCount)) Then
                             Dim sTip As String = objDSTips.getField("Tip")
                             If sTip IsNot Nothing Then
                                 Dim strmTip As New frmTipOfDay
