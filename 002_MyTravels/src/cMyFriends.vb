@@ -364,11 +364,14 @@ Public Class cMyFriends
           ' after its row removal has been saved.
           Dim ods As cldataSet = .GetDataset("Images")
           Dim sImageFile As String
+          Dim bDeleted As Boolean
           Do
+            bDeleted = False
             If IsNumeric(ods.getField("CatID")) Then
               If CDbl(ods.getField("CatID")) = catID Then
                 sImageFile = oReg.decriptThis(CStr(ods.getField("ImageFile")))
                 If ods.DeleteRow() Then
+                  bDeleted = True
                   If .Save Then
                     ' The file path is a plain concatenation, so DataFilePath must end with a path
                     ' separator.
@@ -379,7 +382,8 @@ Public Class cMyFriends
                 End If
               End If
             End If
-          Loop While ods.NextRow
+            ' DeleteRow moves the cursor back to row 1, which is read again before moving on
+          Loop While bDeleted OrElse ods.NextRow
 
           ods = .GetDataset("Category")
           Do
