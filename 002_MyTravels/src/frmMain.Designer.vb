@@ -152,9 +152,9 @@ Partial Class frmMain
         Me.txtNote.Multiline = True
         Me.txtNote.SetBounds(90, 86, 380, 60)
         Me.picImage.BackColor = System.Drawing.Color.Black
-        Me.picImage.SetBounds(90, 154, 380, 220)
+        Me.picImage.SetBounds(90, 154, 380, 200)
         Me.picImage.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
-        Me.lblImageNote.SetBounds(90, 378, 380, 20)
+        Me.lblImageNote.SetBounds(90, 358, 380, 20)
         Me.lblImageNote.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'dlgOpenImages
@@ -165,8 +165,6 @@ Partial Class frmMain
         '
         'frmMain
         '
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(696, 465)
         Me.Controls.Add(Me.panDetails)
         Me.Controls.Add(Me.tvCats)

@@ -142,13 +142,16 @@ Public Class frmMain
 
     Private Sub AddPictures_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddPicturesToolStripMenuItem.Click, tsbAddPictures.Click
         If oCat Is Nothing OrElse dlgOpenImages.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
+        Dim frmAdd As New frmAddImage
         For Each sFile As String In dlgOpenImages.FileNames
-            Dim frmAdd As New frmAddImage
             frmAdd.picAdd.Image = MyTravels.Image.FromFile(sFile)
+            frmAdd.txtNotes.Text = ""
             frmAdd.ShowDialog(Me)
             If frmAdd.bAdd Then oCat.AddImage(sFile, frmAdd.txtNotes.Text)
-            frmAdd.Dispose()
         Next
+        frmAdd.Dispose()
+        ' Under Mono a dialog that ends by hiding itself, as frmAddImage does, leaves its owner disabled
+        Me.Enabled = True
         lImage = 1
         showImage(oCat.FirstImage)
     End Sub

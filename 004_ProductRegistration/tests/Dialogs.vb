@@ -11,6 +11,9 @@ Public Class Dialogs
     ''' Runs the code; each modal form it opens is passed to answer, if given, and then closed
     ''' </summary>
     Public Shared Function Run(ByVal code As Action, Optional ByVal answer As Action(Of Form) = Nothing) As Dialogs
+        ' Forms left by earlier tests are finalized now, not while this code makes its own
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
         Dim oDialogs As New Dialogs
         Dim oError As Exception = Nothing
         Dim oThread As New Thread(Sub()
