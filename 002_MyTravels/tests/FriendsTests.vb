@@ -28,6 +28,11 @@ Public Class FriendsTests
         Return sFile
     End Function
 
+    ''' <summary>Points Application.LocalUserAppDataPath, where frmMain keeps its data, at a new folder</summary>
+    Private Shared Sub NewLocalAppData()
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", IO.Path.Combine(IO.Path.GetTempPath(), "xdg" & Guid.NewGuid.ToString("N")))
+    End Sub
+
     ''' <summary>Runs a test's code on a thread of its own, where no dialog is expected</summary>
     Private Shared Sub RunQuiet(ByVal code As Action)
         Assert.Empty(Dialogs.Run(code).Seen)
@@ -43,8 +48,7 @@ Public Class FriendsTests
 
     <Fact>
     Public Sub T1_FirstStartMakesTheDataFileReady()
-        Dim sData = IO.Path.Combine(IO.Path.GetTempPath(), "xdg" & Guid.NewGuid.ToString("N"))
-        Environment.SetEnvironmentVariable("XDG_DATA_HOME", sData)
+        NewLocalAppData()
         Dim iEntries As Integer = -1
         Dim oDialogs = Dialogs.Run(Sub()
                                        Dim frm As New frmMain
@@ -87,7 +91,7 @@ Public Class FriendsTests
 
     <Fact>
     Public Sub T3_ClosingWithChangesAsksWhetherToSave()
-        Environment.SetEnvironmentVariable("XDG_DATA_HOME", IO.Path.Combine(IO.Path.GetTempPath(), "xdg" & Guid.NewGuid.ToString("N")))
+        NewLocalAppData()
         Dim sAnswer As DialogResult = DialogResult.Cancel
         Dim bOpenAfterCancel As Boolean
         Dim oDialogs = Dialogs.Run(Sub()
