@@ -2,6 +2,8 @@ using System;
 using System.Diagnostics;
 using System.IO;
 using System.Runtime.CompilerServices;
+using System.Security.Cryptography;
+using System.Security.Cryptography.X509Certificates;
 using System.Windows.Forms;
 
 namespace Product_Updater
@@ -11,6 +13,7 @@ namespace Product_Updater
         private string sUpdateFileWebLocation;
         private string sUpdateFileName;
         private string sAppName;
+        private byte[] bUpdateSignature;
 
         public frmMain()
         {
@@ -167,6 +170,8 @@ namespace Product_Updater
                 if (File.Exists(Application.LocalUserAppDataPath + @"\" + sUpdateFileName))
                     File.Delete(Application.LocalUserAppDataPath + @"\" + sUpdateFileName);
                 My.MyProject.Computer.Network.DownloadFile(sUpdateFileWebLocation + sUpdateFileName, Application.LocalUserAppDataPath + @"\" + sUpdateFileName);
+                // The update's detached signature (FILE.sig), checked by installUpdate before the file is run
+                using (var web = new System.Net.WebClient()) { bUpdateSignature = web.DownloadData(sUpdateFileWebLocation + sUpdateFileName + ".sig"); }
                 downloadUpdateRet = true;
             }
             catch (Exception ex)
@@ -186,12 +191,18 @@ namespace Product_Updater
             bool installUpdateRet = default;
             try
             {
-                Process procInvoice = new Process();
-                procInvoice.StartInfo.FileName = Application.LocalUserAppDataPath + @"\" + sUpdateFileName;
-                procInvoice.StartInfo.Arguments = "";
-                procInvoice.StartInfo.CreateNoWindow = true;
-                procInvoice.Start();
-                procInvoice.WaitForExit();
+                // Only an update signed with the key of the publisher's certificate beside this program is run
+                var publisher = new X509Certificate2(File.ReadAllBytes(Application.StartupPath + @"\publisher.cer"));
+                if (!publisher.GetRSAPublicKey().VerifyData(File.ReadAllBytes(Application.LocalUserAppDataPath + @"\" + sUpdateFileName), bUpdateSignature, HashAlgorithmName.SHA256, RSASignaturePadding.Pkcs1))
+                    throw new CryptographicException("The update is not signed by the publisher.");
+                using (Process procInvoice = new Process())
+                {
+                    procInvoice.StartInfo.FileName = Application.LocalUserAppDataPath + @"\" + sUpdateFileName;
+                    procInvoice.StartInfo.Arguments = "";
+                    procInvoice.StartInfo.CreateNoWindow = true;
+                    procInvoice.Start();
+                    procInvoice.WaitForExit();
+                }
                 installUpdateRet = true;
             }
             catch (Exception ex)

@@ -1,8 +1,11 @@
 using System;
 using System.Diagnostics;
 using System.IO;
+using System.Linq;
 using System.Net;
 using System.Net.Sockets;
+using System.Security.Cryptography;
+using System.Security.Cryptography.X509Certificates;
 using Xunit;
 
 namespace Product_Updater.Tests
@@ -15,6 +18,16 @@ namespace Product_Updater.Tests
         public UpdaterTests()
         {
             Directory.CreateDirectory(Path.Combine(folder, "files"));
+            // The program trusts the certificate beside it: the test publisher's
+            File.WriteAllBytes(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "publisher.cer"), Publisher.Export(X509ContentType.Cert));
+        }
+
+        static readonly X509Certificate2 Publisher = new X509Certificate2(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "publisher.pfx"), "", X509KeyStorageFlags.Exportable);
+
+        /// <summary>The test publisher's signature of a file in the site's files folder</summary>
+        byte[] Signature(string file)
+        {
+            return Publisher.GetRSAPrivateKey().SignData(File.ReadAllBytes(Path.Combine(folder, "files", file)), HashAlgorithmName.SHA256, RSASignaturePadding.Pkcs1);
         }
 
         public void Dispose()
@@ -62,6 +75,7 @@ namespace Product_Updater.Tests
         public void U2_UpdateDownloadsAndRunsTheFile()
         {
             File.Copy(typeof(Program).Assembly.Location, Path.Combine(folder, "files", "setup.exe"));
+            File.WriteAllBytes(Path.Combine(folder, "files", "setup.exe.sig"), Signature("setup.exe"));
             string[] shown = RunUpdater(StartSite(), "--update /f=setup.exe /l=http://updates.example/files /n=\"My Travels\"");
             Assert.Equal(new[] {
                 "WINDOW  My Travels Updater|Ready to Update ...",
@@ -74,11 +88,18 @@ namespace Product_Updater.Tests
         public void U2_FailuresAreShownInTheStatus()
         {
             File.WriteAllText(Path.Combine(folder, "files", "notes.sh"), "#!/bin/sh\n");
+            File.WriteAllBytes(Path.Combine(folder, "files", "notes.sh.sig"), Signature("notes.sh"));
+            File.Copy(typeof(Program).Assembly.Location, Path.Combine(folder, "files", "setup.exe"));
+            File.WriteAllBytes(Path.Combine(folder, "files", "setup.exe.sig"), Signature("notes.sh"));
             int port = StartSite();
             Assert.Equal("STATUS Download Failed, Please Try Again Later ...",
                 RunUpdater(port, "--update /f=missing.exe /l=http://updates.example/files /n=App")[2]);
             Assert.Equal("STATUS Application Update Failed, Please Try Again Later ...",
                 RunUpdater(port, "--update /f=notes.sh /l=http://updates.example/files /n=App")[2]);
+            // An update whose signature is not its own is not run
+            Assert.Equal(new[] { "MESSAGE Application Update: The update is not signed by the publisher.", "STATUS Application Update Failed, Please Try Again Later ..." },
+                RunUpdater(port, "--update /f=setup.exe /l=http://updates.example/files /n=App").Skip(1).Take(2));
+            Assert.False(File.Exists(Path.Combine(folder, "ran.txt")));
             Assert.Equal("STATUS Unable to Connect to Download Site, Please Check your Connection, or Try Again Later ...",
                 RunUpdater(ClosedPort(), "--update /f=setup.exe /l=http://updates.example/files /n=App")[1]);
         }
