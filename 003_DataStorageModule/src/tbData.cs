@@ -29,10 +29,10 @@ namespace DataStorageModule
             bool bReturnValue;
             try
             {
-                // Unsaved changes are written before the document is discarded; if Save throws,
-                // the file stays marked open.
+                // Unsaved changes are written before the document is discarded; if Save fails,
+                // the file stays open with its changes and Save's error is reported.
                 if (bFileOpen)
-                { Save(); }
+                { if (!Save()) { return false; } }
                 // A fresh document replaces the old one so a later Open starts from an empty tree.
                 oXMLDom = new XmlDocument();
                 bFileOpen = false;
@@ -84,8 +84,9 @@ namespace DataStorageModule
                 sStorageFileName = filename;
                 if (System.IO.File.Exists(sStorageFilePath + sStorageFileName))
                 {   //open the document
-                    // A load failure, such as malformed XML, leaves bFileOpen unchanged, so a file
-                    // opened earlier is still reported as open.
+                    // A load failure, such as malformed XML, leaves the file closed, so a later Save
+                    // can't write a partly loaded document over it.
+                    bFileOpen = false;
                     oXMLDom.Load(sStorageFilePath + sStorageFileName);
                     bFileOpen = true;
                     bReturnValue = true;
@@ -536,8 +537,8 @@ namespace DataStorageModule
             try
             {
                 // Doubled backslashes are collapsed so an escaped path still points at the same
-                // file.
-                sXMLFileWithPath = xmlFileWithPath.Replace(@"\\", @"\");
+                // file; the first character is kept, so a network path's leading \\ stays.
+                sXMLFileWithPath = xmlFileWithPath.Substring(0, 1) + xmlFileWithPath.Substring(1).Replace(@"\\", @"\");
                 // A missing settings file is created with an empty Settings root so the Load below
                 // always has a document to read.
                 if (!System.IO.File.Exists(sXMLFileWithPath))
@@ -580,13 +581,12 @@ namespace DataStorageModule
                 foreach (XmlNode child in oSettings.ChildNodes)
                 {
                     // xn ends up as the last child scanned; the check that follows discards it
-                    // unless its name really matches. With no children at all xn stays null and
-                    // the dereference falls into the catch.
+                    // unless its name really matches. With no children at all xn stays null.
                     xn = child;
                     if (child.Name == fieldname) { break; }
                 }
                 // Strip out any fieldnames that are similar - but not the same
-                if (xn.Name != fieldname) { xn = null; }
+                if (xn != null && xn.Name != fieldname) { xn = null; }
                 // if the data is supposed to be Binary return a byte array as well as a string
                 if (byteArray != null)
                 {   // Only convert if the field is not empty
@@ -652,14 +652,13 @@ namespace DataStorageModule
                 // If the field was not found, add a new field to the end
                 if (xn == null)
                 {   //Create an XmlElement
-                    // The value goes into CDATA, so markup characters are allowed; a value
-                    // containing "]]>" or a name that is invalid for an element makes the InnerXml
-                    // assignment throw.
-                    string strNode = "<"+fieldname+"><![CDATA["+value+"]]></"+fieldname+">";
-                    XmlDocumentFragment xdon = oXMLDom.CreateDocumentFragment();
-                    xdon.InnerXml = strNode;
+                    // The value goes into CDATA, so markup characters are allowed; CDATA can't
+                    // hold "]]>", so such a value is stored as escaped text. A name that is invalid
+                    // for an element makes CreateElement throw.
+                    XmlElement xeNode = oXMLDom.CreateElement(fieldname);
+                    xeNode.AppendChild(value != null && value.Contains("]]>") ? (XmlNode)oXMLDom.CreateTextNode(value) : oXMLDom.CreateCDataSection(value));
                     //Add the Node
-                    oSettings.AppendChild(xdon);
+                    oSettings.AppendChild(xeNode);
                 }
                 //Save the Document
                 oXMLDom.Save(sXMLFileWithPath);

@@ -62,6 +62,19 @@ namespace DataStorageModule.Tests
             Assert.Equal("Dataset Not Found!", data.LastErrorMessage);
             Assert.False(data.IsError);
             Assert.Equal("", data.LastErrorMessage);
+
+            // A Close whose save fails keeps the file open with its changes
+            data = NewData(out string folder);
+            data.CreateDataSet("Places", new[] { "Name" });
+            data.GetDataSet("Places").AddRow();
+            Directory.Delete(folder, true);
+            Assert.False(data.Close());
+            Assert.True(data.IsError);
+            Assert.True(data.FileOpen);
+            Directory.CreateDirectory(folder);
+            Assert.True(data.Close());
+            Assert.True(data.Open(folder, "data.xml"));
+            Assert.Equal(1, data.GetDataSet("Places").RowCount);
         }
 
         [Fact]
@@ -132,6 +145,11 @@ namespace DataStorageModule.Tests
             Assert.Equal("", again.getValue("Key", ref bytes));
             Assert.Equal(new byte[] { 9, 8 }, bytes);
             Assert.Single(System.Xml.Linq.XDocument.Load(file).Root.Elements("Window_Left"));
+
+            // A value that holds the end of a CDATA section and markup stays one value
+            Assert.True(again.setValue("Note", "a]]><Extra/><![CDATA[b"));
+            Assert.Equal("a]]><Extra/><![CDATA[b", Text(new clSettings(file), "Note"));
+            Assert.Empty(System.Xml.Linq.XDocument.Load(file).Root.Elements("Extra"));
         }
     }
 }
