@@ -29,7 +29,7 @@ Public Class clReg
         Try
             Dim ss() As String
             ss = Split(productVersion, ".")
-            dAppVersion = ss(0) & "." & ss(1)
+            dAppVersion = Double.Parse(ss(0) & "." & ss(1), Globalization.CultureInfo.InvariantCulture)
             lMajorProductVersion = ss(0)
             sProductName = productName
             dTrialLengthInDays = trialLengthInDays
@@ -214,8 +214,8 @@ Public Class clReg
                                 strmTip = Nothing
                             End If
                         End If
-                        objData.Close()
                     End If
+                    objData.Close()
                 End If
             End If
         Catch ex As Exception
@@ -225,16 +225,16 @@ Public Class clReg
     Public Function checkForUpdatedDataFile(ByVal version As Double) As Boolean
         Try
             Dim tFile As String = sDataFilePath & sDataFile
-            Dim tVersion As String = dAppVersion.ToString
+            Dim tVersion As String = dAppVersion.ToString(Globalization.CultureInfo.InvariantCulture)
             Dim tFileVersion As String
             Dim vj As Integer = 0
             Dim vd As Integer = 0
 
             If Not tVersion.Contains(".") Then tVersion &= ".0.0.0" Else tVersion &= ".0.0"
 
-            If version.ToString.Contains(".") Then
+            If version.ToString(Globalization.CultureInfo.InvariantCulture).Contains(".") Then
                 Dim str() As String
-                str = Split(version.ToString, ".")
+                str = Split(version.ToString(Globalization.CultureInfo.InvariantCulture), ".")
                 vd = str(0)
                 vj = str(1)
             Else
@@ -247,7 +247,8 @@ Public Class clReg
                 vj -= 1
             End If
 
-            If vd = 0 And vj = 9 Then
+            ' Below 1.0 the search ends here too, where it passes 0.0
+            If vd <= 0 And vj = 9 Then
                 Dim tf As String = My.Application.Info.DirectoryPath
                 If tf.EndsWith("\") Then
                     tf &= sDataFile
@@ -268,7 +269,7 @@ Public Class clReg
                 Return True
             End If
 
-            If checkForUpdatedDataFile(CDbl(vd.ToString & "." & vj.ToString)) Then Return True
+            If checkForUpdatedDataFile(Double.Parse(vd.ToString & "." & vj.ToString, Globalization.CultureInfo.InvariantCulture)) Then Return True
         Catch ex As Exception
             handleError(ex)
             Return False
@@ -418,7 +419,7 @@ Public Class clReg
                             fOS = "Windows 95"
 
                         Case 10
-                            If OSInfo.Version.Revision.ToString = "2222A" Then
+                            If OSInfo.Version.Build = 2222 Then
                                 fOS = "Windows 98 Second Edition"
                             Else
                                 fOS = "Windows 98"
@@ -458,8 +459,10 @@ Public Class clReg
                         Case 6
                             If OSInfo.Version.Minor = 1 Then
                                 fOS = "Windows 7"
-                            Else
+                            ElseIf OSInfo.Version.Minor = 0 Then
                                 fOS = "Windows Vista"
+                            Else
+                                fOS = OSInfo.VersionString
                             End If
 
                         Case 7

@@ -23,7 +23,7 @@ Public Class frmSupport
         Dim k As Integer
 
         Dim uriResult As Uri = Nothing
-        Uri.TryCreate("http://support.vendorsite.example/app/support.aspx?appid=" & lAppID & "&appversion=" & dAppVersion, UriKind.Absolute, uriResult)
+        Uri.TryCreate("http://support.vendorsite.example/app/support.aspx?appid=" & lAppID & "&appversion=" & dAppVersion.ToString(Globalization.CultureInfo.InvariantCulture), UriKind.Absolute, uriResult)
 
         ' Saved here and restored when the browser finishes loading a document.
         oCur = Me.Cursor

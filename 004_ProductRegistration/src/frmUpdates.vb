@@ -26,7 +26,7 @@ Public Class frmUpdates
 
         Dim auri As Uri = Nothing
         Uri.TryCreate("http://updates.example/products/updates.aspx?appid=" & _
-            lAppID & "&appversion=" & dAppVersion, UriKind.Absolute, auri)
+            lAppID & "&appversion=" & dAppVersion.ToString(Globalization.CultureInfo.InvariantCulture), UriKind.Absolute, auri)
 
         oCur = Me.Cursor
         Me.Cursor = Cursors.AppStarting
@@ -70,11 +70,12 @@ Public Class frmUpdates
 
     Private Sub butUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butUpdate.Click
         Try
-            Dim pr As Process = New Process
-            pr.StartInfo.FileName = "tbProdUp.exe"
-            pr.StartInfo.Arguments = "/f=""" & Replace(sExeName, """", "") & """ /l=""" & Replace(sPatchLink, """", "") & """ /n=""" & Replace(sProductName, """", "") & """"
-            pr.StartInfo.CreateNoWindow = True
-            pr.Start()
+            Using pr As Process = New Process
+                pr.StartInfo.FileName = "tbProdUp.exe"
+                pr.StartInfo.Arguments = "/f=""" & Replace(sExeName, """", "") & """ /l=""" & Replace(sPatchLink, """", "") & """ /n=""" & Replace(sProductName, """", "") & """"
+                pr.StartInfo.CreateNoWindow = True
+                pr.Start()
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Auto Update")
         End Try

@@ -175,5 +175,20 @@ Public Class RegTests
         Assert.True(oReg.checkForUpdatedDataFile(oReg.AppVersion))
         Assert.Contains("Shipped", IO.File.ReadAllText(IO.Path.Combine(sOther, DATA_FILE)))
         IO.File.Delete(sProgramFile)
+
+        ' Below version 1.0, with no file to bring forward, the search ends
+        IO.File.Delete(IO.Path.Combine(sOther, DATA_FILE))
+        Dialogs.Run(Sub() oReg = New clReg(7, "0.5", "Test Product", sOther, DATA_FILE))
+        Assert.False(oReg.checkForUpdatedDataFile(oReg.AppVersion))
+
+        ' Where a comma is the decimal separator, the earlier version's file still comes forward
+        IO.File.Delete(IO.Path.Combine(sNew, DATA_FILE))
+        Dialogs.Run(Sub()
+                        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                        oReg = New clReg(7, "1.2", "Test Product", sNew, DATA_FILE)
+                        Assert.Equal(1.2, oReg.AppVersion)
+                        Assert.True(oReg.checkForUpdatedDataFile(oReg.AppVersion))
+                    End Sub)
+        Assert.Contains("Earlier", IO.File.ReadAllText(IO.Path.Combine(sNew, DATA_FILE)))
     End Sub
 End Class
