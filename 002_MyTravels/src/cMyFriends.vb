@@ -265,6 +265,7 @@ Public Class cMyFriends
                     ods.setField("Note", oReg.encriptThis(oCat.Note))
                     ods.setField("TreeIcon", oCat.TreeIcon.ToString)
                     If .Save() Then
+                      oCat.Update = False
                     Else
                       MsgBox("Unable to Save Changes ...", MsgBoxStyle.Critical, oReg.ProductName)
                     End If
@@ -274,7 +275,6 @@ Public Class cMyFriends
               Loop While ods.NextRow
             End With
           End If
-          oCat.Update = False
         End If
         ' Image changes are saved for every entry, whether or not the entry itself was flagged.
         oCat.SaveImageChanges()
@@ -394,6 +394,9 @@ Public Class cMyFriends
                 End If
                 If Not .Save Then
                   MsgBox("Unable to Save Changes ...", MsgBoxStyle.Critical, oReg.ProductName)
+                Else
+                  ' The entry leaves the list only once its removal is saved
+                  colCats.Remove("CAT" & CStr(catID))
                 End If
                 Exit Do
               End If
@@ -402,8 +405,6 @@ Public Class cMyFriends
 
         End With
       End If
-
-      colCats.Remove("CAT" & CStr(catID))
 
     Catch ex As Exception
       oReg.handleError(ex)
@@ -458,9 +459,9 @@ Public Class cMyFriends
   End Function
   Public Function LastItem() As cCat
     Try
-      ' This only moves the cursor forward. If the cursor is already past Count, for example after
-      ' a deletion, the lookup throws and Nothing is returned.
-      If iCurrentImageIndex < colCats.Count Then
+      ' The cursor moves onto the last entry, also when it is past Count after a deletion; with no
+      ' entries the lookup throws and Nothing is returned.
+      If iCurrentImageIndex <> colCats.Count Then
         iCurrentImageIndex = colCats.Count
       End If
       LastItem = CType(colCats.Item(iCurrentImageIndex), cCat)

@@ -14,6 +14,7 @@ Public Class frmFullScreen
     ''' Ticks to wait between pictures, not a rate: a larger value is slower.
     ''' </summary>
     Private iSpeed As Integer = 15
+    Private bActivated As Boolean = False
 #End Region
 #Region "Initialization"
     Public Sub New(ByRef utilities As clReg, ByRef cat As cCat, ByVal currentImage As Long, Optional ByVal slideShow As Boolean = False)
@@ -30,10 +31,12 @@ Public Class frmFullScreen
 #End Region
 
     ''' <summary>
-    ''' Runs on every activation, not only the first, so the checkmarks, the timer and the picture
-    ''' at lCurrentImage are set again each time the form regains focus.
+    ''' Runs on the first activation only, so Stop, the speed and the picture shown stay as they
+    ''' are when the form regains focus.
     ''' </summary>
     Private Sub frmFullScreen_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+        If bActivated Then Exit Sub
+        bActivated = True
         SpeedNormalToolStripMenuItem.Checked = True
         SpeedSlowToolStripMenuItem.Checked = False
         SpeedSlowestToolStripMenuItem.Checked = False
@@ -66,7 +69,9 @@ Public Class frmFullScreen
             If oImage Is Nothing Then oImage = oCat.FirstImage
             iCounter = 0
 
+            Dim oShown As System.Drawing.Image = pic1.Image
             pic1.Image = Image.FromFile(oReg.DataFilePath & oImage.ImageFileName)
+            If oShown IsNot Nothing Then oShown.Dispose()
             lblNotes.Text = oImage.Note
         End If
 

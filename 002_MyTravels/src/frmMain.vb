@@ -113,6 +113,7 @@ Public Class frmMain
     Private Sub Delete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DeleteToolStripMenuItem.Click, tsbDelete.Click
         If oCat Is Nothing Then Exit Sub
         oFriends.DeleteItem(oCat.CatID)
+        If oFriends.FriendsAndPlacesCollection.Contains("CAT" & oCat.CatID) Then Exit Sub
         tvCats.Nodes.RemoveByKey("CAT" & oCat.CatID)
         oCat = Nothing
         bShowing = True

@@ -86,6 +86,13 @@ Public Class FriendsTests
                      Assert.Equal("Via Roma 1", oLoaded.Address)
                      Assert.Equal("555 0101", oLoaded.Phone2)
                      Assert.Equal("", oLoaded.Phone)
+
+                     ' A save that can't reach the data file keeps the changes pending
+                     oCat.Note = "Pending"
+                     IO.File.Move(oReg.DataFilePath & DATA_FILE, oReg.DataFilePath & "away.xml")
+                     oFriends.SaveItemChanges()
+                     Assert.True(oFriends.ChangesExist)
+                     IO.File.Move(oReg.DataFilePath & "away.xml", oReg.DataFilePath & DATA_FILE)
                  End Sub)
     End Sub
 
@@ -184,7 +191,8 @@ Public Class FriendsTests
                      Dim frm As New frmFullScreen(oReg, oCat, 2, True)
                      frm.Show()
                      ' Under Xvfb no window manager activates the form: the test raises its Activated
-                     GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {EventArgs.Empty})
+                     Dim oActivated = GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                     oActivated.Invoke(frm, {EventArgs.Empty})
                      Assert.Equal("Second", frm.lblNotes.Text)
                      Assert.Equal(8, frm.pic1.Image.Width)
 
@@ -198,6 +206,10 @@ Public Class FriendsTests
                      Assert.False(frm.tpicswap.Enabled)
                      Assert.True(frm.StartToolStripMenuItem.Enabled)
                      Assert.False(frm.SpeedToolStripMenuItem.Enabled)
+                     ' Coming back to the window keeps the show stopped on its picture
+                     oActivated.Invoke(frm, {EventArgs.Empty})
+                     Assert.False(frm.tpicswap.Enabled)
+                     Assert.Equal("First", frm.lblNotes.Text)
                      frm.StartToolStripMenuItem.PerformClick()
                      Assert.True(frm.tpicswap.Enabled)
                      Assert.False(frm.StartToolStripMenuItem.Enabled)
