@@ -1,7 +1,6 @@
 using System;
 using System.Diagnostics;
 using System.IO;
-using System.Runtime.CompilerServices;
 using System.Security.Cryptography;
 using System.Security.Cryptography.X509Certificates;
 using System.Windows.Forms;
@@ -68,13 +67,10 @@ namespace Product_Updater
             }
         }
 
-        [MethodImpl(MethodImplOptions.NoInlining | MethodImplOptions.NoOptimization)]
         private void frmMain_Load(object sender, EventArgs e)
         {
-            string strArg;
-            foreach (var currentStrArg in My.MyProject.Application.CommandLineArgs)
+            foreach (string strArg in My.MyProject.Application.CommandLineArgs)
             {
-                strArg = currentStrArg;
                 string strWork = strArg.Length >= 3 ? strArg.Substring(0, 3) : strArg;
                 if (strWork == "/f=")
                 {
@@ -137,26 +133,20 @@ namespace Product_Updater
                     myReq = null;
                     internetConnectionValidRet = true;
                 }
-                catch (Exception ex)
+                catch (Exception)
                 {
-                    Microsoft.VisualBasic.CompilerServices.ProjectData.SetProjectError(ex);
-                    var e = ex;
                     if (myResp != null)
                     {
                         myResp.Close();
                     }
                     myReq = null;
                     internetConnectionValidRet = false;
-                    Microsoft.VisualBasic.CompilerServices.ProjectData.ClearProjectError();
                 }
             }
             catch (Exception ex)
             {
-                Microsoft.VisualBasic.CompilerServices.ProjectData.SetProjectError(ex);
-                var e = ex;
-                Microsoft.VisualBasic.Interaction.MsgBox(e.Message, Microsoft.VisualBasic.MsgBoxStyle.Critical, "Application Update");
+                Microsoft.VisualBasic.Interaction.MsgBox(ex.Message, Microsoft.VisualBasic.MsgBoxStyle.Critical, "Application Update");
                 internetConnectionValidRet = false;
-                Microsoft.VisualBasic.CompilerServices.ProjectData.ClearProjectError();
             }
 
             return internetConnectionValidRet;
@@ -176,11 +166,8 @@ namespace Product_Updater
             }
             catch (Exception ex)
             {
-                Microsoft.VisualBasic.CompilerServices.ProjectData.SetProjectError(ex);
-                var e = ex;
-                Microsoft.VisualBasic.Interaction.MsgBox(e.Message, Microsoft.VisualBasic.MsgBoxStyle.Critical, "Application Update");
+                Microsoft.VisualBasic.Interaction.MsgBox(ex.Message, Microsoft.VisualBasic.MsgBoxStyle.Critical, "Application Update");
                 downloadUpdateRet = false;
-                Microsoft.VisualBasic.CompilerServices.ProjectData.ClearProjectError();
             }
 
             return downloadUpdateRet;
@@ -195,23 +182,20 @@ namespace Product_Updater
                 var publisher = new X509Certificate2(File.ReadAllBytes(Application.StartupPath + @"\publisher.cer"));
                 if (!publisher.GetRSAPublicKey().VerifyData(File.ReadAllBytes(Application.LocalUserAppDataPath + @"\" + sUpdateFileName), bUpdateSignature, HashAlgorithmName.SHA256, RSASignaturePadding.Pkcs1))
                     throw new CryptographicException("The update is not signed by the publisher.");
-                using (Process procInvoice = new Process())
+                using (Process procUpdate = new Process())
                 {
-                    procInvoice.StartInfo.FileName = Application.LocalUserAppDataPath + @"\" + sUpdateFileName;
-                    procInvoice.StartInfo.Arguments = "";
-                    procInvoice.StartInfo.CreateNoWindow = true;
-                    procInvoice.Start();
-                    procInvoice.WaitForExit();
+                    procUpdate.StartInfo.FileName = Application.LocalUserAppDataPath + @"\" + sUpdateFileName;
+                    procUpdate.StartInfo.Arguments = "";
+                    procUpdate.StartInfo.CreateNoWindow = true;
+                    procUpdate.Start();
+                    procUpdate.WaitForExit();
                 }
                 installUpdateRet = true;
             }
             catch (Exception ex)
             {
-                Microsoft.VisualBasic.CompilerServices.ProjectData.SetProjectError(ex);
-                var e = ex;
-                Microsoft.VisualBasic.Interaction.MsgBox(e.Message, Microsoft.VisualBasic.MsgBoxStyle.Critical, "Application Update");
+                Microsoft.VisualBasic.Interaction.MsgBox(ex.Message, Microsoft.VisualBasic.MsgBoxStyle.Critical, "Application Update");
                 installUpdateRet = false;
-                Microsoft.VisualBasic.CompilerServices.ProjectData.ClearProjectError();
             }
 
             return installUpdateRet;
