@@ -145,8 +145,7 @@ namespace DataStorageModule
                     // so a failed write shows only through IsError.
                     Save();
                     //return a DataSet object
-                    clDataSet clData = new clDataSet(ref xeDataSet);
-                    retVal = clData;
+                    retVal = new clDataSet(ref xeDataSet);
                 }
                 else
                 {   //Error File Not Open
@@ -178,9 +177,7 @@ namespace DataStorageModule
                         {
 
                             XmlElement xeDataSet = (XmlElement)nData;
-                            clDataSet clData = new clDataSet(ref xeDataSet);
-                            retVal = clData;
-                            return retVal;
+                            return new clDataSet(ref xeDataSet);
                         }
                     }
                     // Thrown only so the catch below records the message and sets IsError, giving
@@ -227,9 +224,8 @@ namespace DataStorageModule
         
         public bool SetRow(int row)
         {
-            // Row 0 is the template row, so valid indexes run from 1 to ChildNodes.Count - 1; the
-            // non-short-circuit & is harmless here because both sides are plain comparisons.
-            if (row < oNode.ChildNodes.Count & row > 0)
+            // Row 0 is the template row, so valid indexes run from 1 to ChildNodes.Count - 1.
+            if (row < oNode.ChildNodes.Count && row > 0)
             {
                 iRowNumber = row;
                 oRow = (XmlElement)oNode.ChildNodes.Item(iRowNumber);
@@ -237,7 +233,7 @@ namespace DataStorageModule
             }
             else
             {
-                return false; ;
+                return false;
             }
         }
 
@@ -399,7 +395,7 @@ namespace DataStorageModule
                     if (xn.FirstChild.Value != string.Empty)
                     {   // If the field has no data, return an empty string;
                         // If the field has data, convert it to binary
-                        byteArray = Convert.FromBase64String(xn.FirstChild.Value.ToString());
+                        byteArray = Convert.FromBase64String(xn.FirstChild.Value);
                         // On a binary read the decoded bytes go out through byteArray and the
                         // string result is empty; an empty field leaves byteArray unchanged.
                         retVal = "";
@@ -509,7 +505,6 @@ namespace DataStorageModule
         {
             // The cursor starts on row 1, the first data row after the template; in a set holding
             // only the template row oRow is null.
-            iRowNumber = 1;
             bError = false;
             sLastErrorMessage = "";
             oNode = node;
@@ -594,7 +589,7 @@ namespace DataStorageModule
                     {   //If the value is empty, return empty
                         if (xn.FirstChild.Value != string.Empty)
                         {   // Convert the strING to byte array
-                            byteArray = Convert.FromBase64String(xn.FirstChild.Value.ToString());
+                            byteArray = Convert.FromBase64String(xn.FirstChild.Value);
                             retVal = "";
                         }
                         else
