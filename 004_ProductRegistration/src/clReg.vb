@@ -118,8 +118,8 @@ Public Class clReg
         Get
             Return bTipOfDay
         End Get
-        Set(ByVal shod As Boolean)
-            bTipOfDay = shod
+        Set(ByVal showTip As Boolean)
+            bTipOfDay = showTip
             Dim objData As New DataStorageModule.cldata
             ' Field data
             Dim objDSReg As DataStorageModule.clDataSet
@@ -200,18 +200,18 @@ Public Class clReg
                         If objDSTips.SetRow(RandomNumber(1, objDSTips.RowCount)) Then
                             Dim sTip As String = objDSTips.getField("Tip")
                             If sTip IsNot Nothing Then
-                                Dim strmTip As New frmTipOfDay
-                                strmTip.lblTip.Text = sTip
-                                strmTip.cbShowTip.Checked = bTipOfDay
-                                strmTip.ShowDialog()
+                                Dim frmTip As New frmTipOfDay
+                                frmTip.lblTip.Text = sTip
+                                frmTip.cbShowTip.Checked = bTipOfDay
+                                frmTip.ShowDialog()
                                 objDSReg = objData.GetDataSet("Reg")
-                                If strmTip.cbShowTip.Checked = True Then
+                                If frmTip.cbShowTip.Checked = True Then
                                     bTipOfDay = True
                                 Else
                                     bTipOfDay = False
                                 End If
                                 objDSReg.setField("TipOfDay", bTipOfDay.ToString)
-                                strmTip = Nothing
+                                frmTip = Nothing
                             End If
                         End If
                     End If

@@ -40,8 +40,8 @@ Public Class frmReg
             If txtboxEmail.Text.Trim.Length > 0 Then
                 sEmailAddress = txtboxEmail.Text.Trim
                 'validate the email address (check for exactly one @ symbol)
-                Dim s1() As String = sEmailAddress.Split("@")
-                If s1.GetLength(0) <> 2 Then
+                Dim sEmailParts() As String = sEmailAddress.Split("@")
+                If sEmailParts.GetLength(0) <> 2 Then
                     MsgBox("Please Enter a Valid Email Address ...", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Software Registration")
                     txtboxEmail.Text = ""
                     txtboxEmailVerify.Text = ""
@@ -49,9 +49,9 @@ Public Class frmReg
                     Exit Sub
                 End If
                 'validate the email address (check for at least two domains, for example, test.com )
-                Dim s2() As String = s1(1).Split(".")
+                Dim sDomainParts() As String = sEmailParts(1).Split(".")
                 ' The domain needs a period: "b.com" gives 2 parts, "localhost" gives 1.
-                If s2.GetLength(0) <= 1 Then
+                If sDomainParts.GetLength(0) <= 1 Then
                     MsgBox("Please Enter a Valid Email Address ...", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Software Registration")
                     txtboxEmail.Text = ""
                     txtboxEmailVerify.Text = ""
@@ -101,9 +101,9 @@ Public Class frmReg
             ' WebBrowser1 is a child of PanInitial, so hiding PanInitial would also hide it; the
             ' browser is moved into PanInitial's former table cell and PanInitial is parked on the
             ' form.
-            Dim p As Object = PanInitial.Parent
+            Dim oParent As Object = PanInitial.Parent
             PanInitial.Parent = Me
-            WebBrowser1.Parent = p
+            WebBrowser1.Parent = oParent
             WebBrowser1.Url = regUri
             lblSizeHelp.Visible = True
             Me.Height = 600

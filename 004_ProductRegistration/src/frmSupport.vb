@@ -18,12 +18,12 @@ Public Class frmSupport
         dAppVersion = appVersion
     End Sub
     Private Sub frmSupport_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim va As Object
-        Dim j As Integer
-        Dim k As Integer
+        Dim oParent As Object
+        Dim iHeight As Integer
+        Dim iWidth As Integer
 
-        Dim uriResult As Uri = Nothing
-        Uri.TryCreate("http://support.vendorsite.example/app/support.aspx?appid=" & lAppID & "&appversion=" & dAppVersion.ToString(Globalization.CultureInfo.InvariantCulture), UriKind.Absolute, uriResult)
+        Dim supportUri As Uri = Nothing
+        Uri.TryCreate("http://support.vendorsite.example/app/support.aspx?appid=" & lAppID & "&appversion=" & dAppVersion.ToString(Globalization.CultureInfo.InvariantCulture), UriKind.Absolute, supportUri)
 
         ' Saved here and restored when the browser finishes loading a document.
         oCur = Me.Cursor
@@ -35,19 +35,19 @@ Public Class frmSupport
 
         ' Swap parents: the panel moves onto the form and the browser becomes a child of
         ' TableLayoutPanel1 in the panel's place.
-        va = PanInitial.Parent
+        oParent = PanInitial.Parent
         PanInitial.Parent = Me
-        WebBrowser1.Parent = va
+        WebBrowser1.Parent = oParent
 
-        WebBrowser1.Url = uriResult
+        WebBrowser1.Url = supportUri
         lblSizeHelp.Visible = True
         Me.Height = 600
         Me.Width = 620
-        j = My.Computer.Screen.Bounds.Height
-        k = My.Computer.Screen.Bounds.Width
+        iHeight = My.Computer.Screen.Bounds.Height
+        iWidth = My.Computer.Screen.Bounds.Width
         ' Centres the 620x600 window on the screen, e.g. 1920x1080 gives Left 650 and Top 240.
-        Me.Top = (j - 600) / 2
-        Me.Left = (k - 620) / 2
+        Me.Top = (iHeight - 600) / 2
+        Me.Left = (iWidth - 620) / 2
     End Sub
 
     Private oCur As Cursor

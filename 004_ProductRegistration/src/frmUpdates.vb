@@ -24,25 +24,25 @@ Public Class frmUpdates
 
     Private Sub frmUpdates_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim auri As Uri = Nothing
+        Dim updatesUri As Uri = Nothing
         Uri.TryCreate("http://updates.example/products/updates.aspx?appid=" & _
-            lAppID & "&appversion=" & dAppVersion.ToString(Globalization.CultureInfo.InvariantCulture), UriKind.Absolute, auri)
+            lAppID & "&appversion=" & dAppVersion.ToString(Globalization.CultureInfo.InvariantCulture), UriKind.Absolute, updatesUri)
 
         oCur = Me.Cursor
         Me.Cursor = Cursors.AppStarting
         Me.WebBrowser1.DocumentText = "Contacting Update Server ..."
         Me.WebBrowser1.Visible = True
         Me.PanInitial.Visible = False
-        Dim oPar = Me.PanInitial.Parent
+        Dim oParent = Me.PanInitial.Parent
         Me.PanInitial.Parent = Me
-        Me.WebBrowser1.Parent = oPar
-        Me.WebBrowser1.Url = auri
+        Me.WebBrowser1.Parent = oParent
+        Me.WebBrowser1.Url = updatesUri
         Me.Height = 300
         Me.Width = 400
-        Dim iHt = My.Computer.Screen.Bounds.Height
-        Dim iWd = My.Computer.Screen.Bounds.Width
-        Me.Top = (iHt - 300) / 2
-        Me.Left = (iWd - 400) / 2
+        Dim iHeight = My.Computer.Screen.Bounds.Height
+        Dim iWidth = My.Computer.Screen.Bounds.Width
+        Me.Top = (iHeight - 300) / 2
+        Me.Left = (iWidth - 400) / 2
         Me.butUpdate.Visible = False
     End Sub
     Private Sub WebBrowser1_DocumentCompleted(ByVal sender As System.Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted
@@ -50,16 +50,16 @@ Public Class frmUpdates
         Me.Cursor = oCur
         Dim eAvail = Me.WebBrowser1.Document.GetElementById("bhUpdate")
         If Not eAvail Is Nothing Then
-            Dim dom = eAvail.DomElement
-            Dim sAvail As String = dom.defaultvalue & ""
+            Dim domAvail = eAvail.DomElement
+            Dim sAvail As String = domAvail.defaultvalue & ""
             Select Case sAvail.ToUpper
                 Case "TRUE"
                     Dim eLink = Me.WebBrowser1.Document.GetElementById("bhLink")
-                    Dim d2 = eLink.DomElement
-                    sPatchLink = d2.defaultvalue & ""
+                    Dim domLink = eLink.DomElement
+                    sPatchLink = domLink.defaultvalue & ""
                     Dim eFile = Me.WebBrowser1.Document.GetElementById("bhFile")
-                    Dim d3 = eFile.DomElement
-                    sExeName = d3.defaultvalue & ""
+                    Dim domFile = eFile.DomElement
+                    sExeName = domFile.defaultvalue & ""
                     If sPatchLink.Length > 0 And sExeName.Length > 0 Then
                         Me.butUpdate.Visible = True
                     End If
