@@ -13,7 +13,7 @@ Public Class cMyFriends
   ''' LastItem. A value of 0 means before the first entry, so the first NextItem call returns item
   ''' 1.
   ''' </summary>
-  Private iCurrentImageIndex As Long = 0
+  Private iCurrentItemIndex As Long = 0
   ''' <summary>
   ''' This is stored in the data file under the column name "PictureView", not "AppView".
   ''' </summary>
@@ -113,13 +113,13 @@ Public Class cMyFriends
 
       If oData.Open(oReg.DataFilePath, oReg.DataFile) Then
         With oData
-          Dim ods As cldataSet = .GetDataset("Settings")
+          Dim ods As clDataSet = .GetDataSet("Settings")
           If ods Is Nothing Then
             ' These column names must match the names used by setField and getField in this method
             ' and in SaveAppSettings.
             Dim arr() As String = {"PictureView", "AppMode", "AppHeight", "AppWidth", "AppLeft", "AppTop", _
                                     "AppShowStatusBar", "AppShowToolBar"}
-            ods = .CreateDataset("Settings", arr)
+            ods = .CreateDataSet("Settings", arr)
             If ods Is Nothing Then
               Throw (New Exception("Data File is Corrupt!" & vbNewLine & "Please Contact Melravan Consulting."))
             End If
@@ -167,7 +167,7 @@ Public Class cMyFriends
         With oData
           ' The Settings dataset must already exist, so InitializeAppSettings has to run before
           ' this method.
-          Dim ods As cldataSet = .GetDataset("Settings")
+          Dim ods As clDataSet = .GetDataSet("Settings")
           ods.setField("PictureView", iAppView.ToString)
           ods.setField("AppMode", iAppMode.ToString)
           ods.setField("AppTop", iAppTop.ToString)
@@ -191,10 +191,10 @@ Public Class cMyFriends
       If oData.Open(oReg.DataFilePath, oReg.DataFile) Then
 
         With oData
-          Dim ods As cldataSet = .GetDataset("Category")
+          Dim ods As clDataSet = .GetDataSet("Category")
           If ods Is Nothing Then
             Dim arr() As String = {"CatID", "CatName", "Address", "Phone", "Phone2", "Note", "TreeIcon"}
-            ods = .CreateDataset("Category", arr)
+            ods = .CreateDataSet("Category", arr)
             If ods Is Nothing Then
               Throw (New Exception("Data File is Corrupt!" & vbNewLine & "Please Contact Melravan Consulting."))
             Else
@@ -216,16 +216,16 @@ Public Class cMyFriends
                   ' TreeIcon goes through Integer and then Short. A value outside the Short range
                   ' throws and makes this load return False.
                   ocat = New cCat(oReg, CLng(ods.getField("CatID")), _
-                                        oReg.decriptThis(CType(ods.getField("CatName"), String)), _
-                                        oReg.decriptThis(CType(ods.getField("Address"), String)), _
-                                        oReg.decriptThis(CType(ods.getField("Phone"), String)), _
-                                        oReg.decriptThis(CType(ods.getField("Phone2"), String)), _
-                                        oReg.decriptThis(CType(ods.getField("Note"), String)), _
+                                        oReg.decriptThis(ods.getField("CatName")), _
+                                        oReg.decriptThis(ods.getField("Address")), _
+                                        oReg.decriptThis(ods.getField("Phone")), _
+                                        oReg.decriptThis(ods.getField("Phone2")), _
+                                        oReg.decriptThis(ods.getField("Note")), _
                                         CShort(CInt(ods.getField("TreeIcon"))))
                   ' The key format "CAT" & CatID is also used by GetItem, DeleteItem and
                   ' AddFriend. A duplicate CatID makes Add throw, which ends the load and returns
                   ' False.
-                  colCats.Add(ocat, "CAT" & CStr(ods.getField("CatID")))
+                  colCats.Add(ocat, "CAT" & ods.getField("CatID"))
                 End If
               End If
             Loop While ods.NextRow()
@@ -253,7 +253,7 @@ Public Class cMyFriends
 
           If oData.Open(oReg.DataFilePath, oReg.DataFile) Then
             With oData
-              Dim ods As cldataSet = .GetDataset("Category")
+              Dim ods As clDataSet = .GetDataSet("Category")
               ' Only the first row with a matching CatID is updated.
               Do
                 If IsNumeric(ods.getField("CatID")) Then
@@ -319,7 +319,7 @@ Public Class cMyFriends
 
       If oData.Open(oReg.DataFilePath, oReg.DataFile) Then
         With oData
-          Dim ods As cldataSet = .GetDataset("Category")
+          Dim ods As clDataSet = .GetDataSet("Category")
           ' The new ID is the highest numeric CatID plus one. With IDs 1, 2 and 5 it is 6. With
           ' only the -1 placeholder it is 1.
           Do
@@ -362,14 +362,14 @@ Public Class cMyFriends
         With oData
           ' Image rows are removed before the entry row. Each image file is deleted from disk only
           ' after its row removal has been saved.
-          Dim ods As cldataSet = .GetDataset("Images")
+          Dim ods As clDataSet = .GetDataSet("Images")
           Dim sImageFile As String
           Dim bDeleted As Boolean
           Do
             bDeleted = False
             If IsNumeric(ods.getField("CatID")) Then
               If CDbl(ods.getField("CatID")) = catID Then
-                sImageFile = oReg.decriptThis(CStr(ods.getField("ImageFile")))
+                sImageFile = oReg.decriptThis(ods.getField("ImageFile"))
                 If ods.DeleteRow() Then
                   bDeleted = True
                   If .Save Then
@@ -385,7 +385,7 @@ Public Class cMyFriends
             ' DeleteRow moves the cursor back to row 1, which is read again before moving on
           Loop While bDeleted OrElse ods.NextRow
 
-          ods = .GetDataset("Category")
+          ods = .GetDataSet("Category")
           Do
             If IsNumeric(ods.getField("CatID")) Then
               If CDbl(ods.getField("CatID")) = catID Then
@@ -423,37 +423,37 @@ Public Class cMyFriends
   Public Function NextItem() As cCat
 
     Try
-      iCurrentImageIndex += 1
+      iCurrentItemIndex += 1
       ' At the end of the list, the cursor stays on the last entry and Nothing is returned.
-      If iCurrentImageIndex <= colCats.Count Then
-        NextItem = CType(colCats.Item(iCurrentImageIndex), cCat)
+      If iCurrentItemIndex <= colCats.Count Then
+        NextItem = CType(colCats.Item(iCurrentItemIndex), cCat)
       Else
-        iCurrentImageIndex -= 1
+        iCurrentItemIndex -= 1
         NextItem = Nothing
       End If
 
     Catch ex As Exception
-      iCurrentImageIndex -= 1
+      iCurrentItemIndex -= 1
       NextItem = Nothing
     End Try
   End Function
   Public Function PreviousItem() As cCat
     Try
-      iCurrentImageIndex -= 1
+      iCurrentItemIndex -= 1
       ' The cursor is clamped at 1, so calling this on the first entry returns that entry again
       ' rather than Nothing.
-      If iCurrentImageIndex < 1 Then
-        iCurrentImageIndex = 1
+      If iCurrentItemIndex < 1 Then
+        iCurrentItemIndex = 1
         If colCats.Count > 0 Then
-          PreviousItem = CType(colCats.Item(iCurrentImageIndex), cCat)
+          PreviousItem = CType(colCats.Item(iCurrentItemIndex), cCat)
         Else
           PreviousItem = Nothing
         End If
       Else
-        PreviousItem = CType(colCats.Item(iCurrentImageIndex), cCat)
+        PreviousItem = CType(colCats.Item(iCurrentItemIndex), cCat)
       End If
     Catch ex As Exception
-      iCurrentImageIndex += 1
+      iCurrentItemIndex += 1
       PreviousItem = Nothing
     End Try
   End Function
@@ -461,10 +461,10 @@ Public Class cMyFriends
     Try
       ' The cursor moves onto the last entry, also when it is past Count after a deletion; with no
       ' entries the lookup throws and Nothing is returned.
-      If iCurrentImageIndex <> colCats.Count Then
-        iCurrentImageIndex = colCats.Count
+      If iCurrentItemIndex <> colCats.Count Then
+        iCurrentItemIndex = colCats.Count
       End If
-      LastItem = CType(colCats.Item(iCurrentImageIndex), cCat)
+      LastItem = CType(colCats.Item(iCurrentItemIndex), cCat)
     Catch ex As Exception
       LastItem = Nothing
     End Try
@@ -472,9 +472,9 @@ Public Class cMyFriends
   Public Function FirstItem() As cCat
     Try
       ' The cursor is reset to 1 even when the collection is empty.
-      iCurrentImageIndex = 1
+      iCurrentItemIndex = 1
       If colCats.Count > 0 Then
-        FirstItem = CType(colCats.Item(iCurrentImageIndex), cCat)
+        FirstItem = CType(colCats.Item(iCurrentItemIndex), cCat)
       Else
         FirstItem = Nothing
       End If
